@@ -84,8 +84,9 @@ Partial Module MCP
             Case ClientMessageType.BestScore
 
                 If clientRec IsNot Nothing Then
-                    ' Scores that arrive while btnResetAll is enabled are dropped unread.
-                    If frmServer.btnResetAll.Enabled Then
+                    ' Scores count while a round runs (btnResetAll enabled) and are dropped unread
+                    ' outside it.
+                    If Not frmServer.btnResetAll.Enabled Then
                         Return
                     End If
                     ' The two Int16 values must be read in the order the client writes them.
@@ -161,6 +162,8 @@ Partial Module MCP
             Application.DoEvents()
         Next
         Server.Shutdown("bye")
+        ' Mono ignores Close on a disabled form, so the form is enabled again to close.
+        frmServer.Enabled = True
         frmServer.Close()
     End Sub
 
