@@ -37,7 +37,7 @@ namespace Braretia
             if (CurrentMachineIs(mcp_host)) return;
             if (mcp_host.ToLower() == Environment.MachineName.ToLower()) return;
 
-            NetPeerConfiguration config = new NetPeerConfiguration("BeldaRaBraretia");
+            NetPeerConfiguration config = new NetPeerConfiguration("IxretecDestinationCollegeBraretia");
             config.Port = 16843;
             Client = new NetClient(config);
             // Only Data messages reach the callback; their first byte is read as the
@@ -58,7 +58,7 @@ namespace Braretia
 
             Client.Start();
             // The machine name goes as the connect hail, so the server knows the client before any
-            // ClientName message arrives.
+            // ClientIdentity message arrives.
             Client.Connect(mcp_host, 34861, Client.CreateMessage(Environment.MachineName));
 
             IsActive = true;
@@ -90,7 +90,7 @@ namespace Braretia
         {
             if (Client == null) return;
 
-            NetOutgoingMessage outgoingMessage = CreateMessage(ClientMessageType.ClientName);
+            NetOutgoingMessage outgoingMessage = CreateMessage(ClientMessageType.ClientIdentity);
             outgoingMessage.Write(playerName);
             outgoingMessage.Write(Environment.MachineName);
 
@@ -106,7 +106,7 @@ namespace Braretia
             if (score > 30000 || score < 0) return;
             if (wallsHit > 600 || wallsHit < 0) return;
 
-            NetOutgoingMessage outgoingMessage = CreateMessage(ClientMessageType.RequestBestScores);
+            NetOutgoingMessage outgoingMessage = CreateMessage(ClientMessageType.BestScore);
             outgoingMessage.Write((Int16)score);
             outgoingMessage.Write((Int16)wallsHit);
 
