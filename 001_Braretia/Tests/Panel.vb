@@ -56,7 +56,7 @@ Module Panel
                     Environment.CurrentDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
                     If before IsNot Nothing Then before()
                     shown.Show()
-                    Pump(200)
+                    Student.WaitFor(Function() Boxes.Count > 0) ' the autoconfiguration box, then the server starts
                     ResetServer()
                     body()
                 Catch ex As Exception

@@ -7,6 +7,10 @@ using Direction = Braretia.MazePanel.Direction;
 
 namespace Braretia.Tests
 {
+    /// <summary>
+    /// MazePanel's rules, on the tests' UI thread: Mono ties the Windows Forms context to the
+    /// thread that first makes a control.
+    /// </summary>
     public class MazePanelTests
     {
         private int moved, turned, hit, goals;
@@ -42,52 +46,61 @@ namespace Braretia.Tests
         [Fact]
         public void WallHitMarksTheSideFacingTheBot()
         {
-            var maze = NewMaze();
-            maze.MoveUp();
-            maze.MoveLeft();
-            Assert.Equal(2, hit);
-            Assert.Equal(0, moved);
-            Assert.True(Marked(maze, 1, 0, "bottomHit"));
-            Assert.True(Marked(maze, 0, 1, "rightHit"));
-            Assert.False(Marked(maze, 0, 1, "leftHit"));
+            Ui.Run(() =>
+            {
+                var maze = NewMaze();
+                maze.MoveUp();
+                maze.MoveLeft();
+                Assert.Equal(2, hit);
+                Assert.Equal(0, moved);
+                Assert.True(Marked(maze, 1, 0, "bottomHit"));
+                Assert.True(Marked(maze, 0, 1, "rightHit"));
+                Assert.False(Marked(maze, 0, 1, "leftHit"));
+            });
         }
 
         [Fact]
         public void NoMoveAfterTheGoalUntilResetReplaysTheSameMaze()
         {
-            var maze = NewMaze();
-            maze.UseSmallMaze();
-            var way = Maze.WayToGoal(false);
-            Walk(maze, way);
-            Assert.Equal(1, goals);
-            var steps = moved + turned + hit;
-            maze.MoveUp();
-            maze.MoveLeft();
-            maze.TurnLeft();
-            Assert.Equal(steps + 1, moved + turned + hit);
+            Ui.Run(() =>
+            {
+                var maze = NewMaze();
+                maze.UseSmallMaze();
+                var way = Maze.WayToGoal(false);
+                Walk(maze, way);
+                Assert.Equal(1, goals);
+                var steps = moved + turned + hit;
+                maze.MoveUp();
+                maze.MoveLeft();
+                maze.TurnLeft();
+                Assert.Equal(steps + 1, moved + turned + hit);
 
-            maze.Reset();
-            Walk(maze, way);
-            Assert.Equal(2, goals);
+                maze.Reset();
+                Walk(maze, way);
+                Assert.Equal(2, goals);
+            });
         }
 
         [Fact]
         public void TurnsFromCountsTheFewestQuarterTurns()
         {
-            Assert.Equal(0, Direction.UP.TurnsFrom(Direction.UP));
-            Assert.Equal(1, Direction.RIGHT.TurnsFrom(Direction.DOWN));
-            Assert.Equal(1, Direction.RIGHT.TurnsFrom(Direction.UP));
-            Assert.Equal(2, Direction.LEFT.TurnsFrom(Direction.RIGHT));
+            Ui.Run(() =>
+            {
+                Assert.Equal(0, Direction.UP.TurnsFrom(Direction.UP));
+                Assert.Equal(1, Direction.RIGHT.TurnsFrom(Direction.DOWN));
+                Assert.Equal(1, Direction.RIGHT.TurnsFrom(Direction.UP));
+                Assert.Equal(2, Direction.LEFT.TurnsFrom(Direction.RIGHT));
 
-            // A move into a wall turns nothing; a move turns from the heading to the new direction.
-            var maze = NewMaze();
-            maze.UseSmallMaze();
-            maze.MoveLeft();
-            Assert.Equal(0, turned);
-            var way = Maze.WayToGoal(false);
-            Walk(maze, way);
-            var headings = new[] { Direction.RIGHT }.Concat(way).ToList();
-            Assert.Equal(way.Select((d, i) => headings[i].TurnsFrom(d)).Sum(), turned);
+                // A move into a wall turns nothing; a move turns from the heading to the new direction.
+                var maze = NewMaze();
+                maze.UseSmallMaze();
+                maze.MoveLeft();
+                Assert.Equal(0, turned);
+                var way = Maze.WayToGoal(false);
+                Walk(maze, way);
+                var headings = new[] { Direction.RIGHT }.Concat(way).ToList();
+                Assert.Equal(way.Select((d, i) => headings[i].TurnsFrom(d)).Sum(), turned);
+            });
         }
     }
 }
