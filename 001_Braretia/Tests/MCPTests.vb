@@ -202,15 +202,16 @@ Public Class MCPTests
                       Form.btnNaming.PerformClick()
                       Form.btnStartPlaying.PerformClick()
                       pupil.Send(ClientMessageType.BestScore, 50, 3)
-                      pupil.Send(ClientMessageType.ClientIdentity, "Ada", "PC-01")
-                      Student.WaitFor(Function() Form.lstClients.Items.Count = 1)
-                      Panel.Pump(200)
+                      ' The rename, sent after the score on the same ordered channel, shows that
+                      ' the score has been handled.
+                      pupil.Send(ClientMessageType.ClientIdentity, "Ada L", "PC-01")
+                      Student.WaitFor(Function() ClientRecords.Values.Single().PlayerName = "Ada L")
                       Assert.Empty(GetTopPlayers())
                       Form.txtMinutes.Text = "7"
                       Form.btnStartCountdown.PerformClick()
                       pupil.Send(ClientMessageType.BestScore, 40, 2)
                       Student.WaitFor(Function() Form.lvwLeaderboard.Items.Count = 1)
-                      Assert.Equal({"", "1", "Ada", "40", "2"}, Form.lvwLeaderboard.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+                      Assert.Equal({"", "1", "Ada L", "40", "2"}, Form.lvwLeaderboard.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
                   End Sub)
     End Sub
 
