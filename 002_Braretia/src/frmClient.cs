@@ -99,30 +99,33 @@ namespace Braretia
 
         private void StartPlaying()
         {
-            coding = false;
-            frozen = false;
             runTimer.Stop();
             mazePanel.UseLargeMaze();
             ResetCounts();
-            txtProgram.Visible = false;
-            btnRun.Visible = false;
-            lblStats.Visible = true;
-            ShowScreen(pnlGame);
-            mazePanel.Invalidate();
+            ShowMaze(false);
             mazePanel.Focus();
         }
 
         private void StartCoding()
         {
-            coding = true;
-            frozen = false;
             mazePanel.UseSmallMaze();
-            lblStats.Visible = false;
-            txtProgram.Visible = true;
-            btnRun.Visible = true;
+            ShowMaze(true);
+            txtProgram.Focus();
+        }
+
+        /// <summary>
+        /// Shows the maze screen, with the program box and Run for coding, or the counts for
+        /// playing, and ends a freeze.
+        /// </summary>
+        private void ShowMaze(bool forCoding)
+        {
+            coding = forCoding;
+            frozen = false;
+            lblStats.Visible = !forCoding;
+            txtProgram.Visible = forCoding;
+            btnRun.Visible = forCoding;
             ShowScreen(pnlGame);
             mazePanel.Invalidate();
-            txtProgram.Focus();
         }
 
         private void ResetCounts()
