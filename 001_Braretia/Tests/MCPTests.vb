@@ -97,6 +97,7 @@ Public Class MCPTests
                       Assert.False(Form.btnStartCountdown.Enabled)
                       Form.btnStartPlaying.PerformClick()
                       pupil.Receive(ServerMessageType.StartPlaying)
+                      Assert.NotEqual(Form.btnStartPlaying.BackColor, Form.btnNaming.BackColor)
                       Assert.True(Form.btnStartCountdown.Enabled)
                       Assert.False(Form.btnUnlockSwitch.Enabled)
                       Form.btnStartCoding.Enabled = True

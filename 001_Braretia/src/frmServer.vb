@@ -202,11 +202,16 @@ Public Class frmServer
 
     ' Sets command (mode) button to the "normal" state.
     Public Sub ResetCommandButtonColors()
-        ' Setting UseVisualStyleBackColor back to True is what removes the highlight colour
-        ' applied by SetActiveModeButton.
+        ' ResetBackColor removes the highlight colour applied by SetActiveModeButton (Mono paints
+        ' BackColor even with UseVisualStyleBackColor set); UseVisualStyleBackColor = True then
+        ' gives the button its visual style again on Windows.
+        btnTitleScreen.ResetBackColor()
         btnTitleScreen.UseVisualStyleBackColor = True
+        btnNaming.ResetBackColor()
         btnNaming.UseVisualStyleBackColor = True
+        btnStartPlaying.ResetBackColor()
         btnStartPlaying.UseVisualStyleBackColor = True
+        btnStartCoding.ResetBackColor()
         btnStartCoding.UseVisualStyleBackColor = True
     End Sub
 
