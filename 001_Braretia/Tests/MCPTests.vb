@@ -158,7 +158,9 @@ Public Class MCPTests
                       Dim pupil As New Student("PC-01", "Ada")
                       Form.txtSchool.Text = "Hill School"
                       Answer = DialogResult.Cancel
-                      Form.btnResetAll.Enabled = True
+                      Form.btnNaming.PerformClick()
+                      Form.btnStartPlaying.PerformClick()
+                      Form.btnStartCountdown.PerformClick()
                       Form.btnResetAll.PerformClick()
                       Assert.False(File.Exists("Results.csv"))
                       Answer = DialogResult.OK
@@ -169,6 +171,7 @@ Public Class MCPTests
                       Assert.Empty(ClientRecords)
                       Assert.True(Form.btnNaming.Enabled)
                       Assert.False(Form.btnResetAll.Enabled)
+                      Assert.False(Form.CountdownTimer.Enabled)
                   End Sub)
     End Sub
 

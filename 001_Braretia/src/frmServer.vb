@@ -495,6 +495,7 @@ Public Class frmServer
             txtSchool.Text = ""
             txtMinutes.Text = "7"
             txtMinutes.Enabled = False
+            CountdownTimer.Stop()
             lblTimeLeft.Text = "   ?"
             TimeWarningGiven = False
 
