@@ -196,6 +196,11 @@ Public Class MCPTests
                       Assert.Equal(ClientRecords.Count, Form.lstClients.Items.Count)
                       Assert.True(TeacherClientRecord.IsTeacher)
                       Assert.InRange(Form.lvwLeaderboard.Items.Count, 6, 6)
+                      ' The last row stays selected while the list shrinks under it.
+                      Form.lstClients.SelectedIndex = ClientRecords.Count - 1
+                      ClientRecords.Remove(ClientRecords.Count)
+                      Form.ClientRecordsChanged()
+                      Assert.Equal(ClientRecords.Count - 1, Form.lstClients.SelectedIndex)
                   End Sub)
     End Sub
 

@@ -365,10 +365,10 @@ Public Class frmServer
         UpdateLeaderboard()
         UpdateClientList()
         UpdateCompletion()
-        ' Rebinding the list resets its selection, so the index is captured first and reapplied.
-        ' The list is re-sorted by hostname, so this restores the position, not necessarily the
-        ' same record.
-        lstClients.SelectedIndex = index
+        ' Rebinding the list resets its selection, so the index is captured first and reapplied,
+        ' or the last row where the list has shrunk below it. The list is re-sorted by hostname,
+        ' so this restores the position, not necessarily the same record.
+        lstClients.SelectedIndex = Math.Min(index, lstClients.Items.Count - 1)
     End Sub
 
     Private Sub CountdownTimer_Tick(sender As Object, e As EventArgs) Handles CountdownTimer.Tick
