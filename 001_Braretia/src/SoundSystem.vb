@@ -43,7 +43,9 @@ Module SoundSystem
                 Exit Select
             Case Sounds.FIRST_CODER
                 'FirstCoder is a priority sound, meaning that when it's played, other sounds will be ignored until it's 
-                'done playing
+                'done playing. The flag is set here, before the task starts, so that a request made
+                'right after this one is already dropped.
+                Threading.Volatile.Write(isPrioritySoundPlaying, True)
                 Threading.Tasks.Task.Run(Sub() PlaySoundUninterrupted(sound))
             Case Sounds.TIMER_BEEP, Sounds.GAME_OVER
             Case Else
@@ -60,8 +62,7 @@ Module SoundSystem
 
     Dim isPrioritySoundPlaying As Boolean
     Private Sub PlaySoundUninterrupted(sound As Sounds)
-        Threading.Volatile.Write(isPrioritySoundPlaying, True)
-        ' The flag stays set for the whole playback, which makes PlaySound skip others.
+        ' The flag, set by PlaySound, stays set for the whole playback, which makes PlaySound skip others.
         SoundPlayers(sound).PlaySync()
         Threading.Volatile.Write(isPrioritySoundPlaying, False)
     End Sub

@@ -107,13 +107,13 @@ Public Class frmServer
         Dim TopPlayers = GetTopPlayers()
         Dim NewTopPlayer = TopPlayers.FirstOrDefault
         If NewTopPlayer IsNot Nothing Then
+            ' Snapshot the remaining players.
+            Dim Bottom5 = (From PlayerRec In TopPlayers.Skip(1)
+                Select New PlayerSnapshot With {.ClientRecord = PlayerRec, .BestScore = PlayerRec.BestScore}).ToList
+
             ' Lower scores are better here: a drop in the top player's best score is a new record.
             ' This compares object identity, not names or scores.
             If NewTopPlayer Is PreviousTopPlayer Then
-                ' Snapshot the remaining players.
-                Dim Bottom5 = (From PlayerRec In TopPlayers.Skip(1)
-                    Select New PlayerSnapshot With {.ClientRecord = PlayerRec, .BestScore = PlayerRec.BestScore}).ToList
-
                 ' It's the same guy as before.  Has his new score wiped out all entrants below him?
                 If NewTopPlayer.BestScore < PreviousBestScore Then
                     PreviousBestScore = NewTopPlayer.BestScore
@@ -135,17 +135,16 @@ Public Class frmServer
                     Next
                 End If
 
-                ' PreviousBottom5 is only refreshed while the top player stays the same. After a
-                ' change of leader, the next refresh compares against the snapshot from before
-                ' that change.
-                PreviousBottom5 = Bottom5
-
             Else
                 ' We have a new chart topper and a new best score.
                 PreviousTopPlayer = NewTopPlayer
                 PreviousBestScore = NewTopPlayer.BestScore
                 NewBestScoreSound.Play()
             End If
+
+            ' Refreshed after a change of leader too, so that the next refresh compares against
+            ' the players below the new leader.
+            PreviousBottom5 = Bottom5
         End If
 
         lvwLeaderboard.Items.Clear()
@@ -514,7 +513,8 @@ Public Class frmServer
         ' The file is resolved against the current working directory, created if missing, and each
         ' run is appended after three blank lines.
         Using sw As StreamWriter = File.AppendText("Results.csv")
-            sw.WriteLine("""School:"",""" & txtSchool.Text & """")
+            ' A quote inside a quoted field is written twice, as CSV escapes it.
+            sw.WriteLine("""School:"",""" & txtSchool.Text.Replace("""", """""") & """")
             sw.WriteLine("""Time:""," & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
 
             Dim StudentCount = (From ClientRecord In ClientRecords.Values Where ClientRecord.IsStudent).Count
@@ -532,7 +532,7 @@ Public Class frmServer
             sw.WriteLine("""Rank"",""Student Name"",""Best Score"",""Walls Hit""")
             Dim Rank As Integer = 1
             For Each ClientRecord In ClientRecordsList
-                sw.WriteLine(Rank & ",""" & ClientRecord.PlayerName & """," & ClientRecord.BestScore & "," & ClientRecord.WallsHitForBestScore)
+                sw.WriteLine(Rank & ",""" & ClientRecord.PlayerName.Replace("""", """""") & """," & ClientRecord.BestScore & "," & ClientRecord.WallsHitForBestScore)
                 Rank += 1
             Next
 
