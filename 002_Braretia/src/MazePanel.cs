@@ -440,6 +440,10 @@ namespace Braretia {
 			if (disposing && (components != null)) {
 				components.Dispose();
 			}
+			if (disposing) {
+				foreach (IDisposable drawing in new IDisposable[] { brickBrush, hitBrush, floorSmall, floorLarge, wallSmall, wallLarge, goalSmall, goalLarge, arrowPath })
+					drawing.Dispose();
+			}
 			
 			base.Dispose(disposing);
 		}
