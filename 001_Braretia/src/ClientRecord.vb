@@ -42,7 +42,7 @@ Public Class ClientRecord
     ''' </summary>
     Public Rank As Int32
     ''' <summary>
-    ''' The connection associated with the record, should be unassoiated with player at logon
+    ''' The connection associated with the record, should be unassociated with player at logon
     ''' </summary>
     Public ReadOnly Connection As NetConnection
     ''' <summary>

@@ -11,7 +11,7 @@ Partial Module MCP
     Public ClientRecords As New Dictionary(Of Long, ClientRecord)
     Private Server As NetServer
     Public TeacherClientRecord As ClientRecord
-    Public PreviousBestScore = Integer.MaxValue
+    Public PreviousBestScore As Integer = Integer.MaxValue
     Public PreviousTopPlayer As ClientRecord
     Public FirstCoderSeen As Boolean
     Private GoalReachedOrdinal As Integer = 1
@@ -43,8 +43,8 @@ Partial Module MCP
             Case NetIncomingMessageType.StatusChanged
                 Dim status As NetConnectionStatus = msg.ReadByte()
                 If status = NetConnectionStatus.Connected And msg.SenderConnection.RemoteHailMessage IsNot Nothing Then
-                    Dim reason As String = msg.SenderConnection.RemoteHailMessage.ReadString()
-                    frmServer.txtLog.AppendText("Received connection from " + reason + vbCrLf)
+                    Dim clientHostname As String = msg.SenderConnection.RemoteHailMessage.ReadString()
+                    frmServer.txtLog.AppendText("Received connection from " + clientHostname + vbCrLf)
                 End If
             Case NetIncomingMessageType.Data
                 HandleDataMessage(msg)
@@ -68,11 +68,11 @@ Partial Module MCP
         Select Case msgType
             Case ClientMessageType.ClientIdentity
                 Dim playerName As String = msg.ReadString
-                Dim clientIP As String = msg.ReadString
+                Dim clientHostname As String = msg.ReadString
                 ' Records are keyed by the connection's unique identifier, so a repeated identity
                 ' message only renames the player.
                 If clientRec Is Nothing Then
-                    clientRec = New ClientRecord(msg.SenderConnection, clientIP)
+                    clientRec = New ClientRecord(msg.SenderConnection, clientHostname)
                     clientRec.PlayerName = playerName
                     ClientRecords.Add(connectionID, clientRec)
                     frmServer.NewPlayerAdded()
@@ -251,9 +251,9 @@ Partial Module MCP
         ' the interfaces are enumerated.
         Dim ipPattern As String = ConfigurationManager.AppSettings("IP_Pattern")
         Dim targetRegex As New Regex(ipPattern)
-        For Each netIf As System.Net.NetworkInformation.NetworkInterface In System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces
-            For Each address As System.Net.NetworkInformation.UnicastIPAddressInformation In netIf.GetIPProperties.UnicastAddresses
-                If address.Address.AddressFamily = System.Net.Sockets.AddressFamily.InterNetwork Then
+        For Each netIf As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces
+            For Each address As UnicastIPAddressInformation In netIf.GetIPProperties.UnicastAddresses
+                If address.Address.AddressFamily = AddressFamily.InterNetwork Then
                     Dim testIP = address.Address.ToString
                     If targetRegex.IsMatch(testIP) Then
                         Return testIP

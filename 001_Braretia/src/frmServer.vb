@@ -19,7 +19,7 @@ Public Class frmServer
     Dim TeacherFont As New Font("calibri", 48, FontStyle.Italic)
     Dim TeacherForeColor As Color = Color.FromArgb(120, 100, 80)
     Dim TeacherBackColor As Color = Color.FromArgb(240, 237, 234)
-    Dim ButtonHighlightColor As Object = SystemColors.ActiveCaption
+    Dim ButtonHighlightColor As Color = SystemColors.ActiveCaption
 
     Private Sub frmServer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Use the following to test the ability to quickly generate fake data.
@@ -100,7 +100,7 @@ Public Class frmServer
     Dim PreviousBottom5 As New List(Of PlayerSnapshot)
 
     Public Sub UpdateLeaderboard()
-        Dim i As Integer
+        Dim bestStudentRank As Integer
 
         ' Check to see whether the highest-ranked player is different from last time, and if his
         ' score is higher..
@@ -149,31 +149,31 @@ Public Class frmServer
 
         lvwLeaderboard.Items.Clear()
 
-        i = 0
+        bestStudentRank = 0
         For Each ClientRecord In TopPlayers
-            Dim liw = New ListViewItem
+            Dim item = New ListViewItem
             ' The item's own empty text fills column 0, which is the zero-width colDummy. The
             ' visible values are all sub-items, in the order Rank, Name, Score, Walls.
-            liw.SubItems.Add(ClientRecord.Rank)
-            liw.SubItems.Add(ClientRecord.PlayerName)
-            liw.SubItems.Add(ClientRecord.BestScore)
-            liw.SubItems.Add(ClientRecord.WallsHitForBestScore)
+            item.SubItems.Add(ClientRecord.Rank)
+            item.SubItems.Add(ClientRecord.PlayerName)
+            item.SubItems.Add(ClientRecord.BestScore)
+            item.SubItems.Add(ClientRecord.WallsHitForBestScore)
 
             If ClientRecord.IsTeacher Then
-                liw.BackColor = TeacherBackColor
-                liw.ForeColor = TeacherForeColor
-                liw.Font = TeacherFont
-            ElseIf i = 0 Then
+                item.BackColor = TeacherBackColor
+                item.ForeColor = TeacherForeColor
+                item.Font = TeacherFont
+            ElseIf bestStudentRank = 0 Then
                 ' No teachers can be ranked #1.  The coder with the highest score is ranked #1.
-                i = ClientRecord.Rank
+                bestStudentRank = ClientRecord.Rank
             End If
 
-            If ClientRecord.Rank = i Then
-                liw.Font = BestStudentFont
-                liw.BackColor = BestStudentBackColor
+            If ClientRecord.Rank = bestStudentRank Then
+                item.Font = BestStudentFont
+                item.BackColor = BestStudentBackColor
             End If
 
-            lvwLeaderboard.Items.Add(liw)
+            lvwLeaderboard.Items.Add(item)
         Next
     End Sub
 
@@ -233,7 +233,7 @@ Public Class frmServer
         Else
             FirstCoderSound.Play()
             FirstCoderSeen = True
-            ' Enable the button for Title Screen-- this will bootstrap the proces.
+            ' Enable the button for Title Screen-- this will bootstrap the process.
             btnTitleScreen.Enabled = True
         End If
 
@@ -591,7 +591,7 @@ Public Class frmServer
             Dim ClientRec As New ClientRecord(Nothing, "PC" & i.ToString("00"))
 
             ' Random best score from 3000 through 3195.
-            ClientRec.BestScore = (Rnd.Next(MIN_COUNTDOWN_SECS) * 5) + 3000
+            ClientRec.BestScore = (Rnd.Next(40) * 5) + 3000
             ClientRec.WallsHitForBestScore = Rnd.Next(4)
             ClientRec.Timestamp = Now
 
