@@ -270,17 +270,17 @@ namespace Braretia {
 			}
 
 			// Refresh prev and new cells
-			var g = new Rectangle(prev.X * CELL_SIZE, prev.Y * CELL_SIZE, CELL_SIZE, CELL_SIZE);
-			var h = new Rectangle(next.X * CELL_SIZE, next.Y * CELL_SIZE, CELL_SIZE, CELL_SIZE);
-			var k = Rectangle.Union(g, h);
+			var prevCell = new Rectangle(prev.X * CELL_SIZE, prev.Y * CELL_SIZE, CELL_SIZE, CELL_SIZE);
+			var nextCell = new Rectangle(next.X * CELL_SIZE, next.Y * CELL_SIZE, CELL_SIZE, CELL_SIZE);
+			var dirty = Rectangle.Union(prevCell, nextCell);
 
 			// Matches the 4 pixel shift OnPaint applies to the large maze, or the wrong strip
 			// would repaint.
 			if (CELLS == LARGE_MAZE_SIZE) {
-				k.Offset(4, 4);
+				dirty.Offset(4, 4);
 			}
 
-			Invalidate(k);
+			Invalidate(dirty);
 		}
 
 		public void MoveForward() {
@@ -418,7 +418,7 @@ namespace Braretia {
 					// Skip new lines
 					do {
 						i = reader.Read();
-					} while (i == ('\n') || i == '\r');
+					} while (i == '\n' || i == '\r');
 
 					grid[x, y].state = parseCellFrom(i);
 				}

@@ -15,18 +15,18 @@ namespace Braretia
     class NetworkClient
     {
         // Collab note: Singleton pattern implemented here
-        private static NetworkClient me;
+        private static NetworkClient instance;
         private NetClient Client;
         public readonly bool IsActive;
 
         // Collab note: Singleton pattern implemented here
         internal static NetworkClient Initialize(ServerMessageHandler callback)
         {
-            if (me == null)
+            if (instance == null)
             {
-                me = new NetworkClient(callback);
+                instance = new NetworkClient(callback);
             }
-            return me;
+            return instance;
         }
 
         private NetworkClient(ServerMessageHandler callback)
@@ -35,7 +35,6 @@ namespace Braretia
             // Skips networking when the game server runs on this machine, matched by name
             // (case-insensitive) or by IPv4 address.
             if (CurrentMachineIs(mcp_host)) return;
-            if (mcp_host.ToLower() == Environment.MachineName.ToLower()) return;
 
             NetPeerConfiguration config = new NetPeerConfiguration("IxretecDestinationCollegeBraretia");
             config.Port = 16843;

@@ -1,7 +1,5 @@
 using System;
 using System.Windows.Forms;
-using System.Net.NetworkInformation;
-using System.Net.Sockets;
 
 namespace Braretia
 {
